@@ -3,7 +3,6 @@ Imports System.Net
 Imports System.Text
 Imports Syvivex.MyControls.BoxItem
 Imports Syvivex.MyNetwork.ClientUdp
-Imports Syvivex.MyNetwork.SerialPort
 Imports Syvivex.MyTrace
 Imports DecoderSimulator.My.Resources
 
