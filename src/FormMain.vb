@@ -537,6 +537,11 @@ Public Class FormMain
                     ' Ouvre le port serie
                     PortSerie.Open()
 
+                Else
+
+                    ' Aucun port série n'est listé : la connexion échoue
+                    Throw New ArgumentNullException(NameOf(PortSerie.PortName))
+
                 End If
 
             Else

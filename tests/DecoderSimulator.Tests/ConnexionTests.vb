@@ -84,11 +84,19 @@ Public Class ConnexionTests
             MonBanc.Form.rbAdresseIp.Checked = True
             MonBanc.Form.ciAdresseIp.Text = "300 . 000 . 000 . 001"
             MonBanc.Form.btConnecter.PerformClick()
-            Fermeur.Stop()
 
             Assert.False(MonBanc.Form.Connecte)
             Assert.Equal("Connecter", MonBanc.Form.btConnecter.Text)
             Assert.True(MonBanc.Form.numPortLocal.Enabled)
+            Assert.False(MonBanc.Form.gbDecodeur.Enabled)
+
+            ' Port série choisi sans aucun port listé
+            MonBanc.Form.rbPortSerie.Checked = True
+            MonBanc.Form.cbPortSerie.Items.Clear()
+            MonBanc.Form.btConnecter.PerformClick()
+            Fermeur.Stop()
+
+            Assert.False(MonBanc.Form.Connecte)
             Assert.False(MonBanc.Form.gbDecodeur.Enabled)
         End Using
     End Sub
