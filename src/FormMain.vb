@@ -1026,8 +1026,7 @@ Public Class FormMain
             Else
 
                 ' UDP bytes use code page 1252, set in Initialisation.
-                Dim MyByteDtring() As Byte = Encodage.GetBytes(Chaine)
-                ClientUdp.EnvoyerDonnees(MyByteDtring, New IPEndPoint(ciAdresseIp.Value, CInt(numPortDistant.Value)))
+                ClientUdp.EnvoyerDonnees(Encodage.GetBytes(Chaine), New IPEndPoint(ciAdresseIp.Value, CInt(numPortDistant.Value)))
 
             End If
         End If
