@@ -605,7 +605,7 @@ Public Class FormMain
 #Region "Reception de donnees Port Serie"
 
     ' Données recues port série
-    Private Sub MonPortSerie_DataReceived(sender As Object, e As SerialDataReceivedEventArgs) Handles PortSerie.DataReceived
+    Private Sub PortSerie_DataReceived(sender As Object, e As SerialDataReceivedEventArgs) Handles PortSerie.DataReceived
 
         ' This handler runs on a worker thread. ReadExisting reads the data here, and BeginInvoke
         ' passes the text to DonneesRecue on the UI thread without waiting.
